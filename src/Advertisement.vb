@@ -52,7 +52,7 @@ Class Advertisement
                     For i As Integer = 0 To UBound(DirectCast(o, Array))
                         arr.Add(DirectCast(o, Advertisement())(i).toText)
                     Next
-                    Return Join(arr.ToArray(GetType(String)), Chr(1))
+                    Return Join(DirectCast(arr.ToArray(GetType(String)), String()), Chr(1))
                 End If
                 Return ""
             Else

@@ -43,6 +43,18 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+        Public Property inzeraty() As String
+            Get
+                Return CType(Me("inzeraty"),String)
+            End Get
+            Set
+                Me("inzeraty") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

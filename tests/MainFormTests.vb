@@ -14,4 +14,20 @@ Public Class MainFormTests
         form.Close()
         Assert.Equal(stored, My.Settings.inzeraty)
     End Sub
+
+    <Fact>
+    Public Sub FetchListsEachAdOfThePageOnce()
+        My.Settings.inzeraty = ""
+        Dim form As New MainForm()
+        form.Show()
+        form.btnNacist.PerformClick()
+        form.btnNacist.PerformClick()
+        Dim rows = From item As ListViewItem In form.lvInzeraty.Items
+                   Let ad = DirectCast(item.Tag, Advertisement)
+                   Select String.Join("|", item.SubItems(0).Text, item.SubItems(1).Text, item.SubItems(2).Text, ad.odkaz)
+        Assert.Equal({"Účetní na zkrácený úvazek|14.12.2026|Řehoř a syn s.r.o.|http://localhost:8080/inzerat/1",
+                      "Řidič nákladního vozu|15.12.2026|Doprava Žďár, a.s.|http://localhost:8080/inzerat/2",
+                      "Kuchař/kuchařka|15.12.2026|Hostinec U Dvou Růží|http://localhost:8080/inzerat/3"}, rows)
+        form.Close()
+    End Sub
 End Class

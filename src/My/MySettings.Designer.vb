@@ -55,6 +55,27 @@ Namespace My
                 Me("inzeraty") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://localhost:8080/")>  _
+        Public Property adresa() As String
+            Get
+                Return CType(Me("adresa"),String)
+            End Get
+            Set
+                Me("adresa") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("<tr><td><a href=""(?<odkaz>[^""]*)"">(?<text>[^<]*)</a></td><td>(?<firma>[^<]*)</td><td>(?<datum>[^<]*)</td></tr>")>  _
+        Public ReadOnly Property vzor() As String
+            Get
+                Return CType(Me("vzor"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 

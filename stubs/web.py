@@ -1,5 +1,4 @@
-# Stand-in for the job portal: serves nabidky.html beside it as windows-1250 on 127.0.0.1.
-# Usage: python3 stubs/web.py [port]   (default 8080)
+# Stand-in for the job portal: serves nabidky.html as windows-1250 on 127.0.0.1, port from argv (8080).
 import http.server, pathlib, sys
 
 PAGE = (pathlib.Path(__file__).parent / "nabidky.html").read_text("utf-8").encode("windows-1250")
@@ -8,8 +7,7 @@ class Handler(http.server.BaseHTTPRequestHandler):
     def do_GET(self):
         self.send_response(200)
         self.send_header("Content-Type", "text/html; charset=windows-1250")
-        self.send_header("Content-Length", str(len(PAGE)))
         self.end_headers()
         self.wfile.write(PAGE)
 
-http.server.HTTPServer(("127.0.0.1", int(sys.argv[1]) if len(sys.argv) > 1 else 8080), Handler).serve_forever()
+http.server.HTTPServer(("127.0.0.1", int((sys.argv + ["8080"])[1])), Handler).serve_forever()

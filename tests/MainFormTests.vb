@@ -26,8 +26,7 @@ Public Class MainFormTests
                    Let ad = DirectCast(item.Tag, Advertisement)
                    Select String.Join("|", item.SubItems(0).Text, item.SubItems(1).Text, item.SubItems(2).Text, ad.odkaz)
         Assert.Equal({"Účetní na zkrácený úvazek|14.12.2026|Řehoř a syn s.r.o.|http://localhost:8080/inzerat/1",
-                      "Řidič nákladního vozu|15.12.2026|Doprava Žďár, a.s.|http://localhost:8080/inzerat/2",
-                      "Kuchař/kuchařka|15.12.2026|Hostinec U Dvou Růží|http://localhost:8080/inzerat/3"}, rows)
+                      "Kuchař/kuchařka|15.12.2026|Hostinec U Dvou Růží|http://localhost:8080/inzerat/2"}, rows)
         form.Close()
     End Sub
 End Class

@@ -4,6 +4,7 @@ Public Class MainForm
     Friend WithEvents lvInzeraty As ListView
     Friend WithEvents txtAdresa As TextBox
     Friend WithEvents btnNacist As Button
+    Friend WithEvents btnBarva As Button
     Private inzeraty As New ArrayList
 
     Public Sub New()
@@ -24,8 +25,12 @@ Public Class MainForm
         btnNacist = New Button()
         btnNacist.Text = "Načíst"
         btnNacist.Dock = DockStyle.Right
+        btnBarva = New Button()
+        btnBarva.Text = "Barva..."
+        btnBarva.Dock = DockStyle.Right
         panel.Controls.Add(txtAdresa)
         panel.Controls.Add(btnNacist)
+        panel.Controls.Add(btnBarva)
         Controls.Add(panel)
         Text = "Pracovní úřad"
         Size = New Size(640, 400)
@@ -50,6 +55,16 @@ Public Class MainForm
                 lvInzeraty.Items.Add(ad.toLVI())
             End If
         Next
+    End Sub
+
+    Private Sub btnBarva_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnBarva.Click
+        Dim dialog As New ColorDialog()
+        If dialog.ShowDialog() = DialogResult.OK Then
+            For Each lvi As ListViewItem In lvInzeraty.SelectedItems
+                DirectCast(lvi.Tag, Advertisement).color = dialog.Color.ToArgb()
+                lvi.BackColor = dialog.Color
+            Next
+        End If
     End Sub
 
     Private Sub MainForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed

@@ -6,12 +6,14 @@ Class WebRetrieve
 
     Public Shared Function ReadPage(ByVal url As String) As String
         Dim request As HttpWebRequest = WebRequest.Create(url)
-        Dim response As HttpWebResponse = request.GetResponse()
-        ' Decodes the body with the charset named in the response headers, so each page is read in
-        ' its own declared character set.
-        Dim responseEncoding As Encoding = System.Text.Encoding.GetEncoding(response.CharacterSet)
-        Dim s As StreamReader = New StreamReader(response.GetResponseStream(), responseEncoding)
-        Return s.ReadToEnd()
+        Using response As HttpWebResponse = request.GetResponse()
+            ' Decodes the body with the charset named in the response headers, so each page is read in
+            ' its own declared character set.
+            Dim responseEncoding As Encoding = System.Text.Encoding.GetEncoding(response.CharacterSet)
+            Using s As StreamReader = New StreamReader(response.GetResponseStream(), responseEncoding)
+                Return s.ReadToEnd()
+            End Using
+        End Using
 
     End Function
 

@@ -1,12 +1,16 @@
-# Stand-in for the job portal: serves nabidky.html as windows-1250 on 127.0.0.1, port from argv (8080).
+# Stand-in for the job portal: serves nabidky.html as windows-1250 over keep-alive HTTP/1.1 on 127.0.0.1,
+# port from argv (8080).
 import http.server, pathlib, sys
 
 PAGE = (pathlib.Path(__file__).parent / "nabidky.html").read_text("utf-8").encode("windows-1250")
 
 class Handler(http.server.BaseHTTPRequestHandler):
+    protocol_version = "HTTP/1.1"
+
     def do_GET(self):
         self.send_response(200)
         self.send_header("Content-Type", "text/html; charset=windows-1250")
+        self.send_header("Content-Length", str(len(PAGE)))
         self.end_headers()
         self.wfile.write(PAGE)
 

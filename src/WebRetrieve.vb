@@ -8,8 +8,12 @@ Class WebRetrieve
         Dim request As HttpWebRequest = WebRequest.Create(url)
         Using response As HttpWebResponse = request.GetResponse()
             ' Decodes the body with the charset named in the response headers, so each page is read in
-            ' its own declared character set.
-            Dim responseEncoding As Encoding = System.Text.Encoding.GetEncoding(response.CharacterSet)
+            ' its own declared character set; a name this system doesn't know falls back to its default.
+            Dim responseEncoding As Encoding = System.Text.Encoding.Default
+            Try
+                responseEncoding = System.Text.Encoding.GetEncoding(response.CharacterSet)
+            Catch ex As ArgumentException
+            End Try
             Using s As StreamReader = New StreamReader(response.GetResponseStream(), responseEncoding)
                 Return s.ReadToEnd()
             End Using

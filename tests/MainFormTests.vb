@@ -27,6 +27,9 @@ Public Class MainFormTests
                    Select String.Join("|", item.SubItems(0).Text, item.SubItems(1).Text, item.SubItems(2).Text, ad.odkaz)
         Assert.Equal({"Účetní na zkrácený úvazek|14.12.2026|Řehoř a syn s.r.o.|http://localhost:8080/inzerat/1",
                       "Kuchař/kuchařka|15.12.2026|Hostinec U Dvou Růží|http://localhost:8080/inzerat/2"}, rows)
+        form.txtAdresa.Text = "http://localhost:8080/?charset=neznama"
+        form.btnNacist.PerformClick()
+        Assert.Equal(2, form.lvInzeraty.Items.Count)
         form.Close()
     End Sub
 End Class

@@ -9,9 +9,9 @@ Class WebRetrieve
         Using response As HttpWebResponse = request.GetResponse()
             ' Decodes the body with the charset named in the response headers, so each page is read in
             ' its own declared character set; a name this system doesn't know falls back to its default.
-            Dim responseEncoding As Encoding = System.Text.Encoding.Default
+            Dim responseEncoding As Encoding = Encoding.Default
             Try
-                responseEncoding = System.Text.Encoding.GetEncoding(response.CharacterSet)
+                responseEncoding = Encoding.GetEncoding(response.CharacterSet)
             Catch ex As ArgumentException
             End Try
             Using s As StreamReader = New StreamReader(response.GetResponseStream(), responseEncoding)

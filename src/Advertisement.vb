@@ -9,11 +9,11 @@ Class Advertisement
             Return Me.text & " " & Me.firma & " " & Me.datum
         End Get
     End Property
-    Public Sub New(ByVal t As String, ByVal f As String, ByVal d As String, ByVal o As String)
-        Me.text = t
-        Me.firma = f
-        Me.datum = d
-        Me.odkaz = o
+    Public Sub New(ByVal text As String, ByVal firma As String, ByVal datum As String, ByVal odkaz As String)
+        Me.text = text
+        Me.firma = firma
+        Me.datum = datum
+        Me.odkaz = odkaz
     End Sub
     Public Function toLVI()
         Dim lvi As ListViewItem = New ListViewItem(New String() {Me.text, Me.datum, Me.firma})

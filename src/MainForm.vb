@@ -68,10 +68,6 @@ Public Class MainForm
     End Sub
 
     Private Sub MainForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
-        Dim ads(lvInzeraty.Items.Count - 1) As Advertisement
-        For i As Integer = 0 To ads.GetUpperBound(0)
-            ads(i) = lvInzeraty.Items(i).Tag
-        Next
-        My.Settings.inzeraty = Advertisement.Convert(ads)
+        My.Settings.inzeraty = Advertisement.Convert(inzeraty.ToArray(GetType(Advertisement)))
     End Sub
 End Class
